@@ -1,3 +1,5 @@
+Imports System.IO
+
 ' The calls a host program makes: create, read a text, choose a language, list languages.
 Public Class HostTests
    Inherits LangFiles
@@ -19,6 +21,16 @@ Public Class HostTests
       Assert.Equal("Save", T(2))      ' blank in French
       Assert.Equal("Help", T(3))      ' missing in French
       Assert.Null(T(4))
+   End Sub
+
+   <Fact>
+   Public Sub CustomFileTakesPrecedence()
+      Directory.CreateDirectory(Path.Combine(LangDir, "Custom"))
+      File.WriteAllLines(Path.Combine(LangDir, "Custom", "French.lang"), {"1=Ouvrir..."})
+      Dim T As New frmTranslator(App)
+      T.Language = "French"
+      Assert.Equal("Ouvrir...", T(1))
+      Assert.Equal("New", T(0))       ' the default French file is not read
    End Sub
 
    <Fact>

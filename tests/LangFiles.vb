@@ -1,4 +1,5 @@
 Imports System.IO
+Imports System.Reflection
 
 <Assembly: CollectionBehavior(CollectionBehavior.CollectionPerAssembly)>
 
@@ -18,7 +19,30 @@ Public MustInherit Class LangFiles
       SaveSetting(App, "Localisation", "Language", "English")
    End Sub
 
+   ' The editor as a host shows it.
+   Protected Function ShowEditor() As frmTranslator
+      Editor = New frmTranslator(App)
+      Editor.Show()
+      Return Editor
+   End Function
+   Private Editor As frmTranslator
+
+   ' Raises a control's event as a user's action does, through its protected On... method.
+   Protected Shared Sub Raise(ByVal Target As Object, ByVal Method As String, ByVal e As EventArgs)
+      Target.GetType().GetMethod(Method, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Target, {e})
+   End Sub
+
+   Protected Shared Sub Press(ByVal Editor As frmTranslator, ByVal Button As ToolBarButton)
+      Raise(Editor.tbMain, "OnButtonClick", New ToolBarButtonClickEventArgs(Button))
+   End Sub
+
+   ' The list's rows as "translation|English", in display order.
+   Protected Shared Function Rows(ByVal Editor As frmTranslator) As String()
+      Return Editor.lvTranslations.Items.Cast(Of ListViewItem)().Select(Function(LI) LI.Text & "|" & LI.SubItems(1).Text).ToArray()
+   End Function
+
    Public Sub Dispose() Implements IDisposable.Dispose
+      If Editor IsNot Nothing Then Editor.Dispose()
       Directory.Delete(LangDir, True)
    End Sub
 End Class
