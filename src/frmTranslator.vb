@@ -258,6 +258,7 @@ Public Class frmTranslator
       Dim Btn As ToolBarButton
       Dim Cmd As String
       Dim Newlang As String
+      Dim HelpText As String
       Dim I As Integer
 
 
@@ -278,7 +279,9 @@ Public Class frmTranslator
             SaveLang(LangName)
          Case "Help"
             For I = 0 To UBound(Languages)
+               HelpText = HelpText & Languages(I) & vbCrLf
             Next
+            MsgBox(HelpText, MsgBoxStyle.Information, "Help")
       End Select
    End Sub
 

@@ -159,6 +159,17 @@ Public Class EditorTests
       Assert.Equal(F.English.Width, F.Lang.Width)
    End Sub
 
+   <Fact>
+   Public Sub HelpShowsTheLanguages()
+      Dim F = ShowEditor()
+      Using D As New Dialogs("OK")
+         Press(F, F.tcHelp)
+         Assert.StartsWith("Help: ", D.Seen.Single())
+         Assert.Contains("English" & vbCrLf, D.Seen(0))
+         Assert.Contains("French" & vbCrLf, D.Seen(0))
+      End Using
+   End Sub
+
    Private Shared Sub AssertClosingAsksToSave(ByVal F As frmTranslator)
       Using D As New Dialogs("No")
          F.Close()
