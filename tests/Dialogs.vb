@@ -1,8 +1,9 @@
 Imports System.Reflection
 
 ' Answers the message and input boxes that a call opens, in turn, from a timer that ticks in
-' their modal loop: a reply is a DialogResult name for a message box, the text to enter for an
-' input box. A box beyond the replies is cancelled, so none is left open.
+' their modal loop: a reply is the button to click in a message box, the text to enter in an
+' input box. A box beyond the replies, or whose buttons do not fit the reply, gets its last
+' button (No, Cancel or OK), so none is left open.
 Public Class Dialogs
    Implements IDisposable
 
@@ -21,15 +22,17 @@ Public Class Dialogs
          If TypeOf Box Is frmTranslator OrElse Box Is Answered Then Continue For
          Answered = Box
          Dim Reply As String = If(Replies.Count > 0, Replies.Dequeue(), Nothing)
-         Dim Input = Box.Controls.OfType(Of TextBox).FirstOrDefault()
+         Dim Input = Box.Controls.OfType(Of TextBox)().FirstOrDefault()
          If Input Is Nothing Then
             Seen.Add(Box.Text & ": " & CStr(Box.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Box)))
-            Box.DialogResult = If(Reply Is Nothing, DialogResult.Cancel, [Enum].Parse(GetType(DialogResult), Reply))
          Else
-            Seen.Add(Box.Text & ": " & Box.Controls.OfType(Of Label).First().Text)
+            Seen.Add(Box.Text & ": " & Box.Controls.OfType(Of Label)().First().Text)
             Input.Text = Reply
-            Box.DialogResult = If(Reply Is Nothing, DialogResult.Cancel, DialogResult.OK)
+            Reply = If(Reply Is Nothing, "Cancel", "OK")
          End If
+         Dim Buttons = Box.Controls.OfType(Of Button)()
+         Dim Choice = If(Buttons.FirstOrDefault(Function(B) B.Text = Reply), Buttons.Last())
+         Choice.PerformClick()
          Exit For
       Next
    End Sub

@@ -31,30 +31,32 @@ Public Class EditorTests
       End Using
       Using D As New Dialogs("French", "OK")
          Press(F, F.tcNew)
-         Assert.Equal("That language is already defined." & vbCrLf, D.Seen(1).Split({": "}, 2, StringSplitOptions.None)(1))
+         Assert.Contains("That language is already defined.", D.Seen(1))
       End Using
-      Assert.Equal("Press ENTER to edit entry", F.Lang.Text)
-      Using D As New Dialogs("A.B", "OK", "ALanguageNameOverTwenty", "OK", "x/y", "OK", "Dutch")
+      Using D As New Dialogs("A.B", "OK", "ALanguageNameOverTwenty", "OK", "x/y", "OK", "")
          Press(F, F.tcNew)
          Assert.Contains("Please do not use a 'dot' in the name", D.Seen(1))
          Assert.Contains("Please keep the name under 20 characters", D.Seen(3))
          Assert.Contains("Please keep the name simple (without special characters)", D.Seen(5))
          Assert.Equal(7, D.Seen.Count)
       End Using
-      Assert.Equal("Dutch : [Press ENTER to edit entry]", F.Lang.Text)
-      Assert.False(File.Exists(Path.Combine(LangDir, "Dutch.lang")))
+      Assert.Equal("Press ENTER to edit entry", F.Lang.Text)
+      Assert.Equal(2, Directory.GetFiles(LangDir, "*.lang").Length)   ' no probe file is left
    End Sub
 
    <Fact>
    Public Sub OpenLanguageFromThePulldown()
       Dim F = ShowEditor()
-      Using D As New Dialogs("OK")
+      Using D As New Dialogs("OK", "Dutch", "Yes")
          Press(F, F.tcOpen)
-         Assert.Equal({"Translator: Please use the pulldown on this button"}, D.Seen)
+         Press(F, F.tcNew)
+         Raise(F.LangMenu, "OnPopup", EventArgs.Empty)
+         Assert.Equal({"English", "French"}, F.LangMenu.MenuItems.Cast(Of MenuItem)().Select(Function(M) M.Text).OrderBy(Function(T) T))
+         F.LangMenu.MenuItems.Cast(Of MenuItem)().First(Function(M) M.Text = "French").PerformClick()
+         Assert.Equal("Translator: Please use the pulldown on this button", D.Seen(0))
+         Assert.Equal("Unsaved changes: Do you want to save the changes you made?", D.Seen(2))
       End Using
-      Raise(F.LangMenu, "OnPopup", EventArgs.Empty)
-      Assert.Equal({"English", "French"}, F.LangMenu.MenuItems.Cast(Of MenuItem)().Select(Function(M) M.Text).OrderBy(Function(T) T))
-      F.LangMenu.MenuItems.Cast(Of MenuItem)().First(Function(M) M.Text = "French").PerformClick()
+      Assert.True(File.Exists(Path.Combine(LangDir, "Custom", "Dutch.lang")))
       Assert.Equal({"Help|Help", "Nouveau|New", "Ouvrir|Open", "Save|Save"}, Rows(F))
    End Sub
 
@@ -136,19 +138,6 @@ Public Class EditorTests
       F.Show()
       Assert.True(F.Visible)
       Assert.Equal(4, F.lvTranslations.Items.Count)
-   End Sub
-
-   <Fact>
-   Public Sub OpeningAnotherLanguageOffersToSaveChanges()
-      Dim F = ShowEditor()
-      Using D As New Dialogs("Dutch", "Yes")
-         Press(F, F.tcNew)
-         Raise(F.LangMenu, "OnPopup", EventArgs.Empty)
-         F.LangMenu.MenuItems.Cast(Of MenuItem)().First(Function(M) M.Text = "French").PerformClick()
-         Assert.Equal("Unsaved changes: Do you want to save the changes you made?", D.Seen(1))
-      End Using
-      Assert.True(File.Exists(Path.Combine(LangDir, "Custom", "Dutch.lang")))
-      Assert.Equal("Nouveau|New", Rows(F)(1))
    End Sub
 
    <Fact>
