@@ -6,6 +6,7 @@ Public Class HostTests
 
    <Fact>
    Public Sub CreateReadsTheSavedLanguage()
+      DeleteSetting(App)
       Assert.Equal("English", New frmTranslator(App).Language)
       SaveSetting(App, "Localisation", "Language", "French")
       Dim T As New frmTranslator(App)
