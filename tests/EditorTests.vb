@@ -14,12 +14,10 @@ Public Class EditorTests
    <Fact>
    Public Sub NewLanguageStartsFromEnglish()
       Dim F = ShowEditor()
-      Using D As New Dialogs("Dutch")
-         Press(F, F.tcNew)
-      End Using
+      NewLanguage(F, "Dutch")
       Assert.Equal({"Help|Help", "New|New", "Open|Open", "Save|Save"}, Rows(F))
       Assert.Equal("Dutch : [Press ENTER to edit entry]", F.Lang.Text)
-      AssertClosingAsksToSave(F)
+      AssertClosingAsks(F, "Unsaved changes: Do you want to save the changes you made?")
    End Sub
 
    <Fact>
@@ -71,23 +69,18 @@ Public Class EditorTests
       Box.Text = "Aide"
       Raise(Box, "OnKeyDown", New KeyEventArgs(Keys.Enter))
       Assert.Equal("Aide|Help", Rows(F)(0))
-      AssertClosingAsksToSave(F)
+      AssertClosingAsks(F, "Unsaved changes: Do you want to save the changes you made?")
    End Sub
 
    <Fact>
    Public Sub SaveWritesTheCustomFile()
       Dim F = ShowEditor()
-      Using D As New Dialogs("Dutch")
-         Press(F, F.tcNew)
-      End Using
+      NewLanguage(F, "Dutch")
       Press(F, F.tcSave)
       Assert.Equal("Done!", F.statMain.Text)
       Assert.Equal({"0=New", "1=Open", "2=Save", "3=Help"}, File.ReadAllLines(Path.Combine(LangDir, "Custom", "Dutch.lang")).OrderBy(Function(L) L))
       Assert.True(File.Exists(Path.Combine(LangDir, "Dutch.lang")))
-      Using D As New Dialogs()
-         F.Close()
-         Assert.Empty(D.Seen)
-      End Using
+      AssertClosingAsks(F)
    End Sub
 
    <Fact>
@@ -130,10 +123,7 @@ Public Class EditorTests
    <Fact>
    Public Sub CloseHidesAndShowsAgain()
       Dim F = ShowEditor()
-      Using D As New Dialogs()
-         F.Close()
-         Assert.Empty(D.Seen)
-      End Using
+      AssertClosingAsks(F)
       Assert.False(F.Visible)
       F.Show()
       Assert.True(F.Visible)
@@ -159,10 +149,17 @@ Public Class EditorTests
       End Using
    End Sub
 
-   Private Shared Sub AssertClosingAsksToSave(ByVal F As frmTranslator)
+   Private Shared Sub NewLanguage(ByVal F As frmTranslator, ByVal Name As String)
+      Using D As New Dialogs(Name)
+         Press(F, F.tcNew)
+      End Using
+   End Sub
+
+   ' Closes the editor, answering No to a save question, and checks the boxes it showed.
+   Private Shared Sub AssertClosingAsks(ByVal F As frmTranslator, ByVal ParamArray Boxes() As String)
       Using D As New Dialogs("No")
          F.Close()
-         Assert.Equal({"Unsaved changes: Do you want to save the changes you made?"}, D.Seen)
+         Assert.Equal(Boxes, D.Seen)
       End Using
    End Sub
 End Class
