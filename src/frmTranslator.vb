@@ -269,6 +269,7 @@ Public Class frmTranslator
          Case "New"
             Newlang = AskForLangName()
             If Len(Newlang) > 0 Then
+               DoDirtyActions()
                LangName = Newlang
                lvTranslations.Columns(0).Text = LangName & " : [Press ENTER to edit entry]"
                LoadList()
@@ -309,6 +310,7 @@ Public Class frmTranslator
       LangName = Item.Text
       LoadLang(LangName)
       ShowLang()
+      mDirty = False
    End Sub
 
    Private Function AskForLangName() As String
@@ -382,7 +384,7 @@ Public Class frmTranslator
 
       If Len(tFind.Text) = 0 Then Exit Sub
       With lvTranslations
-         If .Items.Count < 2 Then Exit Sub
+         If .Items.Count < 1 Then Exit Sub
 
          If .SelectedItems.Count = 0 Then
             FromPos = 0

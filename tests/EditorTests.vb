@@ -17,6 +17,11 @@ Public Class EditorTests
       NewLanguage(F, "Dutch")
       Assert.Equal({"Help|Help", "New|New", "Open|Open", "Save|Save"}, Rows(F))
       Assert.Equal("Dutch : [Press ENTER to edit entry]", F.Lang.Text)
+      Using D As New Dialogs("German", "Yes")   ' the next new language first asks to save Dutch
+         Press(F, F.tcNew)
+         Assert.Equal("Unsaved changes: Do you want to save the changes you made?", D.Seen.Last())
+      End Using
+      Assert.True(File.Exists(Path.Combine(LangDir, "Custom", "Dutch.lang")))
       AssertClosingAsks(F, "Unsaved changes: Do you want to save the changes you made?")
    End Sub
 
