@@ -255,15 +255,13 @@ Public Class frmTranslator
    End Sub
 
    Private Sub tbMain_ButtonClick(ByVal sender As Object, ByVal e As System.Windows.Forms.ToolBarButtonClickEventArgs) Handles tbMain.ButtonClick
-      Dim Btn As ToolBarButton
       Dim Cmd As String
       Dim Newlang As String
       Dim HelpText As String
       Dim I As Integer
 
 
-      Btn = e.Button
-      Cmd = Btn.Tag
+      Cmd = e.Button.Tag
 
       Select Case Cmd
          Case "New"
@@ -379,7 +377,7 @@ Public Class frmTranslator
 
 
    Private Sub FindText()
-      Dim FromPos, I, Length As Integer
+      Dim FromPos, I As Integer
       Dim Text As String
 
       If Len(tFind.Text) = 0 Then Exit Sub
@@ -400,7 +398,6 @@ Public Class frmTranslator
          End If
 
          Text = tFind.Text
-         Length = Len(Text)
 
          For I = FromPos To .Items.Count - 1
             ' The match is case-insensitive and searches only the translation column.
