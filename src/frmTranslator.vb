@@ -97,8 +97,8 @@ Public Class frmTranslator
       Dim Col As Integer
       ' Each column gets half the list width less 8, so 504 gives 244 per column.
       Col = CInt(lvTranslations.Width / 2) - 8
-      lvTranslations.Columns(0).Width = Col
-      lvTranslations.Columns(1).Width = Col
+      Lang.Width = Col
+      English.Width = Col
    End Sub
 
    Private Sub frmTranslator_Closing(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.Closing
@@ -269,7 +269,7 @@ Public Class frmTranslator
             If Len(Newlang) > 0 Then
                DoDirtyActions()
                LangName = Newlang
-               lvTranslations.Columns(0).Text = LangName & " : [Press ENTER to edit entry]"
+               Lang.Text = LangName & " : [Press ENTER to edit entry]"
                LoadList()
             End If
          Case "Open"
