@@ -181,7 +181,7 @@ Public Class frmTranslator
 
    Private Sub LoadLangBase(ByVal Lang As String)
       Dim Data As String
-      Dim Id As String
+      Dim Translation As String
       Dim Index As Integer
       Dim AppPathLang As String = AppPath & "Lang\Custom\" & Lang & ".lang"
       Dim SR As StreamReader
@@ -198,14 +198,14 @@ Public Class frmTranslator
             Data = SR.ReadLine
             If Data Is Nothing Then Exit Do
 
-            Id = Data.Substring(InStr(Data, "="))
+            Translation = Data.Substring(InStr(Data, "="))
             ' A line may exist with an index but no translation in the custom (or default) language
             ' If this is the case, default to English
-            If Len(Trim(Id)) > 0 Then
+            If Len(Trim(Translation)) > 0 Then
                Index = CInt(Data.Substring(0, InStr(Data, "=") - 1))
                ' The array grows to the highest id seen, and ids never listed stay Nothing.
                If Index > UBound(TextArray) Then ReDim Preserve TextArray(Index)
-               TextArray(Index) = Id
+               TextArray(Index) = Translation
             End If
          Loop
 
@@ -313,31 +313,31 @@ Public Class frmTranslator
 
    Private Function AskForLangName() As String
       Dim Load As Boolean
-      Dim Dialog, Id As String
-      Dim FiCurrentCust As IO.FileInfo
+      Dim Dialog, Newlang As String
+      Dim FiNewLang As IO.FileInfo
       Dim SW As IO.StreamWriter
 
 
       Do
          Dialog = ""
-         Id = Trim(InputBox("What do you want to call the language?"))
+         Newlang = Trim(InputBox("What do you want to call the language?"))
          ' An empty answer or an existing language returns Nothing, which the caller's Len check
          ' treats as cancel.
-         If Len(Id) = 0 Then Exit Function
+         If Len(Newlang) = 0 Then Exit Function
 
          Try
-            FiCurrentCust = New IO.FileInfo(AppPath & "Lang\" & Id & ".lang")
-            If FiCurrentCust.Exists = True Then
+            FiNewLang = New IO.FileInfo(AppPath & "Lang\" & Newlang & ".lang")
+            If FiNewLang.Exists = True Then
                MsgBox("That language is already defined." & vbCrLf)
                Exit Function
             End If
 
             ' Creating and deleting a probe file tests whether the name is usable as a file name;
             ' any failure is reported through Dialog and the prompt repeats.
-            SW = New StreamWriter(AppPath & "Lang\" & Id & ".lang")
+            SW = New StreamWriter(AppPath & "Lang\" & Newlang & ".lang")
             SW.Close()
-            FiCurrentCust.Delete()
-            FiCurrentCust = Nothing
+            FiNewLang.Delete()
+            FiNewLang = Nothing
             SW = Nothing
             Load = True
          Catch Ex As Exception
@@ -345,11 +345,11 @@ Public Class frmTranslator
          End Try
          ' Load is reset so an over-long or dotted name is asked for again even though the probe
          ' file worked.
-         If Len(Id) > 20 Then
+         If Len(Newlang) > 20 Then
             Dialog = Dialog & "Please keep the name under 20 characters" & vbCrLf
             Load = False
          End If
-         If InStr(Id, ".") > 0 Then
+         If InStr(Newlang, ".") > 0 Then
             Dialog = Dialog & "Please do not use a 'dot' in the name" & vbCrLf
             Load = False
          End If
@@ -357,7 +357,7 @@ Public Class frmTranslator
       Loop Until Load
 
 
-      Return Id
+      Return Newlang
    End Function
 
    Private Sub lvTranslations_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles lvTranslations.KeyUp
