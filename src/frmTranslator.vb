@@ -258,6 +258,7 @@ Public Class frmTranslator
       Dim Cmd As String
       Dim Newlang As String
       Dim HelpText As String
+      Dim LangList() As String
       Dim I As Integer
 
 
@@ -277,8 +278,9 @@ Public Class frmTranslator
          Case "Save"
             SaveLang(LangName)
          Case "Help"
-            For I = 0 To UBound(Languages)
-               HelpText = HelpText & Languages(I) & vbCrLf
+            LangList = Languages
+            For I = 0 To UBound(LangList)
+               HelpText = HelpText & LangList(I) & vbCrLf
             Next
             MsgBox(HelpText, MsgBoxStyle.Information, "Help")
       End Select
